@@ -1,0 +1,27 @@
+Imports System.Windows.Forms.Form
+Imports SWXMenue.AboutBox1
+
+Public Class ShowSettings
+    Inherits System.Windows.Forms.Form
+    Private si As Global.SWXMenue.SWXMenue.SWXMenue.MyIcons
+    ''' <summary>
+    ''' btnSetup has DialogResult.Cancel, so it closes this window returning Cancel, and the handler
+    ''' adds nothing.
+    ''' </summary>
+    Private Sub btnSetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetup.Click
+    End Sub
+
+    Private Sub ShowSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Me.Icon = si.Information
+        Me.PictureBox1.Image = si.Information.ToBitmap
+    End Sub
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        ' A new about box on each click, shown modally.
+        Dim FormAbout As New AboutBox1
+        FormAbout.ShowDialog()
+        FormAbout.Timer1.Enabled = True
+        FormAbout.Focus()
+        FormAbout.Refresh()
+    End Sub
+End Class
