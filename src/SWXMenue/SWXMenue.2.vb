@@ -63,6 +63,31 @@ Namespace SWXMenue
 #End Region
 
 #Region "Event Methods"
+        ' The host's events are Subs and these handlers Functions, so each delegate is kept for
+        ' RemoveHandler: a new AddressOf there would not match the attached one.
+        Private activeDocChangeHandler As SldWorks.SldWorks.ActiveDocChangeNotifyEventHandler
+        Private documentLoadHandler As SldWorks.SldWorks.DocumentLoadNotifyEventHandler
+        Private fileNewHandler As SldWorks.SldWorks.FileNewNotify2EventHandler
+        Private activeModelDocChangeHandler As SldWorks.SldWorks.ActiveModelDocChangeNotifyEventHandler
+
+        Sub AttachSWEvents()
+            activeDocChangeHandler = AddressOf SldWorks_ActiveDocChangeNotify
+            documentLoadHandler = AddressOf SldWorks_DocumentLoadNotify
+            fileNewHandler = AddressOf SldWorks_FileNewNotify2
+            activeModelDocChangeHandler = AddressOf SldWorks_ActiveModelDocChangeNotify
+            AddHandler iSwApp.ActiveDocChangeNotify, activeDocChangeHandler
+            AddHandler iSwApp.DocumentLoadNotify, documentLoadHandler
+            AddHandler iSwApp.FileNewNotify2, fileNewHandler
+            AddHandler iSwApp.ActiveModelDocChangeNotify, activeModelDocChangeHandler
+        End Sub
+
+        Sub DetachSWEvents()
+            RemoveHandler iSwApp.ActiveDocChangeNotify, activeDocChangeHandler
+            RemoveHandler iSwApp.DocumentLoadNotify, documentLoadHandler
+            RemoveHandler iSwApp.FileNewNotify2, fileNewHandler
+            RemoveHandler iSwApp.ActiveModelDocChangeNotify, activeModelDocChangeHandler
+        End Sub
+
         ''' <summary>
         ''' These handlers are empty and return 0, the default Integer.
         ''' </summary>

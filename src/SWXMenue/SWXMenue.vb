@@ -85,4 +85,25 @@ Namespace SWXMenue
         End Function
 
     End Class
+
+    Public Class DrawingEventHandler
+        Inherits DocumentEventHandler
+
+        Private WithEvents iDrawing As SldWorks.DrawingDoc
+
+        Public Overrides Function Init(ByVal sw As SldWorks.SldWorks, ByVal addin As SWXMenue, ByVal model As SldWorks.ModelDoc2) As Boolean
+            userAddin = addin
+            iDrawing = CType(model, DrawingDoc)
+            iDocument = CType(iDrawing, ModelDoc2)
+            iSwApp = sw
+        End Function
+
+        Public Function DrawingDoc_DestroyNotify() As Integer
+            DetachEventHandlers()
+        End Function
+
+        Public Function DrawingDoc_NewSelectionNotify() As Integer
+        End Function
+
+    End Class
 End Namespace
