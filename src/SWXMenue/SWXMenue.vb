@@ -61,6 +61,22 @@ Namespace SWXMenue
         Public Function PartDoc_NewSelectionNotify() As Integer
         End Function
 
+        Private destroyHandler As ModelDoc2.DestroyNotifyEventHandler
+        Private newSelectionHandler As ModelDoc2.NewSelectionNotifyEventHandler
+
+        Public Overrides Function AttachEventHandlers() As Boolean
+            destroyHandler = AddressOf PartDoc_DestroyNotify
+            newSelectionHandler = AddressOf PartDoc_NewSelectionNotify
+            AddHandler iPart.DestroyNotify, destroyHandler
+            AddHandler iPart.NewSelectionNotify, newSelectionHandler
+        End Function
+
+        Public Overrides Function DetachEventHandlers() As Boolean
+            RemoveHandler iPart.DestroyNotify, destroyHandler
+            RemoveHandler iPart.NewSelectionNotify, newSelectionHandler
+            userAddin.DetachModelEventHandler(iDocument)
+        End Function
+
     End Class
 
     Public Class AssemblyEventHandler
@@ -84,6 +100,22 @@ Namespace SWXMenue
         Public Function AssemblyDoc_NewSelectionNotify() As Integer
         End Function
 
+        Private destroyHandler As ModelDoc2.DestroyNotifyEventHandler
+        Private newSelectionHandler As ModelDoc2.NewSelectionNotifyEventHandler
+
+        Public Overrides Function AttachEventHandlers() As Boolean
+            destroyHandler = AddressOf AssemblyDoc_DestroyNotify
+            newSelectionHandler = AddressOf AssemblyDoc_NewSelectionNotify
+            AddHandler iAssembly.DestroyNotify, destroyHandler
+            AddHandler iAssembly.NewSelectionNotify, newSelectionHandler
+        End Function
+
+        Public Overrides Function DetachEventHandlers() As Boolean
+            RemoveHandler iAssembly.DestroyNotify, destroyHandler
+            RemoveHandler iAssembly.NewSelectionNotify, newSelectionHandler
+            userAddin.DetachModelEventHandler(iDocument)
+        End Function
+
     End Class
 
     Public Class DrawingEventHandler
@@ -103,6 +135,22 @@ Namespace SWXMenue
         End Function
 
         Public Function DrawingDoc_NewSelectionNotify() As Integer
+        End Function
+
+        Private destroyHandler As ModelDoc2.DestroyNotifyEventHandler
+        Private newSelectionHandler As ModelDoc2.NewSelectionNotifyEventHandler
+
+        Public Overrides Function AttachEventHandlers() As Boolean
+            destroyHandler = AddressOf DrawingDoc_DestroyNotify
+            newSelectionHandler = AddressOf DrawingDoc_NewSelectionNotify
+            AddHandler iDrawing.DestroyNotify, destroyHandler
+            AddHandler iDrawing.NewSelectionNotify, newSelectionHandler
+        End Function
+
+        Public Overrides Function DetachEventHandlers() As Boolean
+            RemoveHandler iDrawing.DestroyNotify, destroyHandler
+            RemoveHandler iDrawing.NewSelectionNotify, newSelectionHandler
+            userAddin.DetachModelEventHandler(iDocument)
         End Function
 
     End Class
