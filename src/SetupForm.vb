@@ -9,7 +9,7 @@ Public Class SetupForm
     Const RegAnwendung As String = "BRAVIBEX"
     Const RegSection As String = "Einstellungen"
 #End Region
-    Private si As Global.SWXMenue.SWXMenue.SWXMenue.MyIcons
+    Private si As New Global.SWXMenue.SWXMenue.SWXMenue.MyIcons(SystemIcons.Application, SystemIcons.Asterisk, SystemIcons.Error, SystemIcons.Exclamation, SystemIcons.Hand, SystemIcons.Information, SystemIcons.Question, SystemIcons.Warning, SystemIcons.WinLogo)
 
     Private Sub SetupForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Icon = si.Question

@@ -3,7 +3,7 @@ Imports SWXMenue.AboutBox1
 
 Public Class ShowSettings
     Inherits System.Windows.Forms.Form
-    Private si As Global.SWXMenue.SWXMenue.SWXMenue.MyIcons
+    Private si As New Global.SWXMenue.SWXMenue.SWXMenue.MyIcons(SystemIcons.Application, SystemIcons.Asterisk, SystemIcons.Error, SystemIcons.Exclamation, SystemIcons.Hand, SystemIcons.Information, SystemIcons.Question, SystemIcons.Warning, SystemIcons.WinLogo)
     ''' <summary>
     ''' btnSetup has DialogResult.Cancel, so it closes this window returning Cancel, and the handler
     ''' adds nothing.

@@ -155,6 +155,7 @@ Namespace SWXMenue
             End If
             mySetupForm.ShowDialog()
             If mySetupForm.DialogResult = Windows.Forms.DialogResult.OK Then
+                GetRegistry()
             End If
             mySetupForm.Dispose()
 
