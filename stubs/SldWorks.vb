@@ -43,11 +43,13 @@ Namespace SldWorks
 
         ''' <summary>Appends the menu to the menu bar of a document type; Position is not kept.</summary>
         Public Function AddMenu(ByVal DocType As Integer, ByVal Menu As String, ByVal Position As Integer) As Integer
-            If FindMenu(DocType, Menu) Is Nothing Then
-                menus(DocType).Add(New ToolStripMenuItem(Menu))
+            Dim item As ToolStripMenuItem = FindMenu(DocType, Menu)
+            If item Is Nothing Then
+                item = New ToolStripMenuItem(Menu)
+                menus(DocType).Add(item)
                 ShowMenus()
             End If
-            Return menus(DocType).IndexOf(FindMenu(DocType, Menu))
+            Return menus(DocType).IndexOf(item)
         End Function
 
         Public Function AddMenuItem2(ByVal DocType As Integer, ByVal Cookie As Integer, ByVal MenuItem As String, ByVal Position As Integer, ByVal MenuCallback As String, ByVal MenuEnableMethod As String, ByVal HintString As String) As Integer
