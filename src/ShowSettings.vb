@@ -17,11 +17,12 @@ Public Class ShowSettings
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        ' A new about box on each click, shown modally.
+        ' A new about box on each click, shown modally with its countdown and disposed after.
         Dim FormAbout As New AboutBox1
-        FormAbout.ShowDialog()
         FormAbout.Timer1.Enabled = True
+        FormAbout.ShowDialog()
         FormAbout.Focus()
         FormAbout.Refresh()
+        FormAbout.Dispose()
     End Sub
 End Class
