@@ -29,6 +29,7 @@ Namespace SWXMenue
             aRegKey.SetValue(Nothing, 0)
             aRegKey.SetValue("Description", "SWXMenue")
             aRegKey.SetValue("Title", "SWXMenue")
+            aRegKey.Close()
 
             'Toolbar
             aRegPath = "Software\SolidWorks\AddInsStartup\{" + t.GUID.ToString() + "}"
@@ -36,6 +37,7 @@ Namespace SWXMenue
             ' registration.
             aRegKey = aUserKey.CreateSubKey(aRegPath)
             aRegKey.SetValue(Nothing, 0)
+            aRegKey.Close()
 
         End Sub
 
