@@ -22,7 +22,7 @@ Namespace SWXMenue
             Public Warning As Icon
             Public WinLogo As Icon
             Sub New(ByVal Application As Icon, ByVal Asterisk As Icon, ByVal [Error] As Icon, ByVal Exclamation As Icon, ByVal Hand As Icon, ByVal Information As Icon, ByVal Question As Icon, ByVal Warning As Icon, ByVal WinLogo As Icon)
-                Me.Application = SystemIcons.Application
+                Me.Application = Application
                 Me.Asterisk = Asterisk
                 Me.Error = [Error]
                 Me.Exclamation = Exclamation
