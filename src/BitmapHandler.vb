@@ -26,6 +26,9 @@ Public Class BitmapHandler
     Public Function CreateFileFromResourceBitmap(ByVal bitmapName As String) As String
         ' Creates an empty file with a unique name right away.
         Dim tmpFileName As String = System.IO.Path.GetTempFileName()
+        ' Keep all created files to handle proper cleanup at the end of the 
+        ' userAddin session
+        files.Add(tmpFileName)
 
         Dim executingAssembly As [Assembly] = [Assembly].GetAssembly(Me.GetType())
         ' Nothing comes back for an unknown resource name, and the Bitmap constructor then throws
@@ -36,9 +39,6 @@ Public Class BitmapHandler
             resourceBitmap.Save(tmpFileName)
 
             Dim result As String = tmpFileName
-            ' Keep all created files to handle proper cleanup at the end of the 
-            ' userAddin session
-            files.Add(tmpFileName)
 
             Return result
         Catch ex1 As Exception
