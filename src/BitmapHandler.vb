@@ -38,9 +38,7 @@ Public Class BitmapHandler
         Try
             resourceBitmap.Save(tmpFileName)
 
-            Dim result As String = tmpFileName
-
-            Return result
+            Return tmpFileName
         Catch ex1 As Exception
             ' A failed save returns an empty string; callers must check for it.
             Return ""

@@ -130,15 +130,13 @@ Namespace SWXMenue
             iSwApp = Nothing
             GC.Collect()
 
-            Dim TB As Boolean = True
-
             If ShowSplashScreen Then
                 SaveSetting(RegAnwendung, RegSection, "SWX-USERMENUE-SHOWSPLASHSCREEN", "1")
             Else
                 SaveSetting(RegAnwendung, RegSection, "SWX-USERMENUE-SHOWSPLASHSCREEN", "0")
             End If
 
-            Return TB
+            Return True
         End Function
         ''' <summary>
         ''' Menus are built only in ConnectToSW. With restart True the user is told to reload the
@@ -260,9 +258,7 @@ Namespace SWXMenue
                             End If
                         End If
                     Loop
-                    Dim FileNum(0) As Integer
-                    FileNum(0) = i
-                    FileClose(FileNum)
+                    FileClose(i)
                 Catch ex As Exception
                     MessageBox.Show("Fehler beim Öffnen der Menü-Datei: " & vbCrLf & ex.ToString, "FEHLER", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     ' Entries read before the failure stay in the arrays and are still built into
