@@ -541,13 +541,13 @@ Namespace SWXMenue
                     MessageBox.Show("Fehler in Definition des Makros!", "FEHLER", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
                 End If
-                Dim ProcName As String
-                Dim MacName As String
-                ProcName = Zeile(1)
-                MacName = Zeile(2)
+                Dim ModuleName As String
+                Dim ProcedureName As String
+                ModuleName = Zeile(1)
+                ProcedureName = Zeile(2)
                 Exec = Zeile(0)
                 If System.IO.File.Exists(Exec) Then
-                    iSwApp.RunMacro(Exec, ProcName, MacName)
+                    iSwApp.RunMacro(Exec, ModuleName, ProcedureName)
                 Else
                     MessageBox.Show("Makro-Datei" & vbCrLf & Exec & vbCrLf & "nicht gefunden!", MyMenueName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
