@@ -123,7 +123,7 @@ Namespace SWXMenue
 #End Region
 
 #Region "MenuMethods"
-#Region "ExecprocedureMethodCallCount"
+#Region "Callbacks"
         ''' <summary>
         ''' SolidWorks calls these by the name "callback" &amp; number, which BuildMenues builds.
         ''' There must be one for each slot up to MaxActions (30). Raising MaxActions needs matching
