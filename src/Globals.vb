@@ -1,6 +1,6 @@
-Public Class Globals
+Public Module Globals
     ''' <summary>
     ''' Shared in memory by all code. False until something sets it.
     ''' </summary>
-    Public Shared ShowSplashScreen As Boolean
-End Class
+    Public ShowSplashScreen As Boolean
+End Module
